@@ -114,7 +114,7 @@ Partial Public Class Main
     ''' </summary>
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
 
-        If mGeneral.vCompleto = False Then
+        If mGeneral.vCompleto = True Then
 
 
             Select Case ComboBox1.SelectedIndex
@@ -317,7 +317,7 @@ Partial Public Class Main
             Case 0
                 fUndo()
             Case 1
-                If mGeneral.vCompleto = True Then
+                If mGeneral.vCompleto = False Then
                     MsgBox("Trial")
                     vFileM = "negro" & "-" & vFileO
                 Else
@@ -461,7 +461,7 @@ Partial Public Class Main
         If Val(vTemp.ToString()) = RPNGen() And Val(vValue1.ToString()) = 1 Then
             vCompleto = True
         Else
-            vCompleto = True
+            vCompleto = False
         End If
 
     End Function

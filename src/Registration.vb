@@ -103,7 +103,7 @@ Public Class Registration
             RKr = OpenNETCF.Win32.Registry.CurrentUser.CreateSubKey("Software\Microsoft")
             RKr.SetValue("LongKST", 1)
 
-            RKr = OpenNETCF.Win32.Registry.CurrentUser.CreateSubKey("Software\SolvoLia KeySkin")
+            RKr = OpenNETCF.Win32.Registry.CurrentUser.CreateSubKey("Software\PC Counselor KeySkin")
             ' The stored value is the key computed from the owner name, not the typed text.
             RKr.SetValue("RKey", Convert.ToInt32(RPNGen()))
 

@@ -1,0 +1,8 @@
+Public Class About
+    Inherits System.Windows.Forms.Form
+
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+End Class
