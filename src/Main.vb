@@ -286,6 +286,7 @@ Partial Public Class Main
         Dim keyLM As RegistryKey
         keyLM = Registry.LocalMachine.CreateSubKey("MUI")
         keyLM.SetValue("Enable", 1)
+        keyLM.Close()
 
         ' CleanW.exe is unpacked from the keyskin.dll archive into the startup folder only when it
         ' is not already there. fUndo does the same.
@@ -356,10 +357,10 @@ Partial Public Class Main
         mGeneral.Unzip(mGeneral.AppPath() & "\keyskin.dll", "\Windows", vFileM)
 
         ' File.Move will not overwrite an existing target, so the live file has to be moved aside
-        ' before the new one is renamed into its place. This requires that _temp.bak does not
-        ' already exist. Otherwise this move fails silently and the next one fails as well,
-        ' because the live name is still taken.
+        ' before the new one is renamed into its place. A _temp.bak left from an earlier move is
+        ' deleted first.
         Try
+            System.IO.File.Delete("\Windows\" & "_temp.bak")
             System.IO.File.Move("\Windows\" & vFileO, "\Windows\" & "_temp.bak")
         Catch TheEx As Exception
         End Try
@@ -527,10 +528,11 @@ Partial Public Class Main
         Dim keyLM As RegistryKey
         Dim vLang As String
         vLang = CheckLang()
+        ' File.Move will not overwrite an existing target, so a _temp.bak left from an earlier
+        ' move is deleted first.
+        System.IO.File.Delete("\Windows\" & "_temp.bak")
         If vLang = "ENG" Then
             If System.IO.File.Exists("\Windows\msim.dll.0409.mui") Then
-                ' File.Move throws if _temp.bak is already present, and nothing here catches that
-                ' exception.
                 System.IO.File.Move("\Windows\" & "msim.dll.0409.mui", "\Windows\" & "_temp.bak")
             End If
         ElseIf vLang = "SPA" Then

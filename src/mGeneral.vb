@@ -308,6 +308,8 @@ Module mGeneral
                 strOStype = "WM2003"
                 OSType = strOStype
             End If
+        Else
+            OSType = strOStype
         End If
     End Function
 
@@ -581,6 +583,7 @@ Module mGeneral
         End While
 
         strByte.Close()
+        UnZ.Close()
         BWriter_FileContents.Close()
         FStream_FileContents.Close()
 

@@ -7,9 +7,10 @@ Public Class SkinTests
     <Theory>
     <InlineData("Letter Recognizer", "msim.dll.0409.mui")>
     <InlineData("Reconocedor de letras", "msimes.dll.0c0a.mui")>
-    Public Sub ActivateBlackSwapsInTheBlackSkinAndTheNextStartSelectsIt(ByVal recognizer As String, ByVal live As String)
+    Public Sub ActivateBlackSwapsInTheBlackSkinOverAnOldBackupAndTheNextStartSelectsIt(ByVal recognizer As String, ByVal live As String)
         Device.Lay(recognizer)
         IO.File.WriteAllText("/Windows/" & live, "earlier")
+        IO.File.WriteAllText("/Windows/_temp.bak", "left from an earlier move")
         Using main As New KeySkin.Main
             main.Show()
             main.ComboBox1.SelectedIndex = 1
@@ -29,9 +30,10 @@ Public Class SkinTests
     End Sub
 
     <Fact>
-    Public Sub UndoMovesTheLiveFileAsideAndStoresDefault()
+    Public Sub UndoMovesTheLiveFileAsideOverAnOldBackupAndStoresDefault()
         Device.Lay("Letter Recognizer")
         IO.File.WriteAllText("/Windows/msim.dll.0409.mui", "negro-msim.dll.0409.mui")
+        IO.File.WriteAllText("/Windows/_temp.bak", "left from an earlier move")
         Using main As New KeySkin.Main
             main.Show()
             Assert.Throws(Of DllNotFoundException)(Sub() main.ButtonEx2.PerformClick())
