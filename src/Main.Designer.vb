@@ -142,9 +142,9 @@ Partial Class Main
         '
         'ButtonEx1
         '
-        Me.ButtonEx1.ActiveBackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.ButtonEx1.ActiveBackColor = System.Drawing.Color.FromArgb(255, 128, 128)
         Me.ButtonEx1.ActiveForeColor = System.Drawing.Color.Black
-        Me.ButtonEx1.BackColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.ButtonEx1.BackColor = System.Drawing.Color.FromArgb(0, 192, 192)
         Me.ButtonEx1.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Bold)
         Me.ButtonEx1.ForeColor = System.Drawing.Color.Navy
         Me.ButtonEx1.ImageAlign = OpenNETCF.Drawing.ContentAlignment.MiddleCenter
@@ -154,9 +154,9 @@ Partial Class Main
         '
         'ButtonEx2
         '
-        Me.ButtonEx2.ActiveBackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.ButtonEx2.ActiveBackColor = System.Drawing.Color.FromArgb(255, 128, 128)
         Me.ButtonEx2.ActiveForeColor = System.Drawing.Color.Black
-        Me.ButtonEx2.BackColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.ButtonEx2.BackColor = System.Drawing.Color.FromArgb(0, 192, 192)
         Me.ButtonEx2.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Bold)
         Me.ButtonEx2.ForeColor = System.Drawing.Color.Navy
         Me.ButtonEx2.ImageAlign = OpenNETCF.Drawing.ContentAlignment.MiddleCenter

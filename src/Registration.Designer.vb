@@ -50,7 +50,7 @@ Partial Class Registration
         'ButtonEx1
         '
         Me.ButtonEx1.ActiveBackColor = System.Drawing.Color.Navy
-        Me.ButtonEx1.ActiveForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.ButtonEx1.ActiveForeColor = System.Drawing.Color.FromArgb(224, 224, 224)
         Me.ButtonEx1.BackColor = System.Drawing.Color.Blue
         Me.ButtonEx1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold)
         Me.ButtonEx1.ForeColor = System.Drawing.Color.Yellow
