@@ -37,7 +37,7 @@ Module mGeneral
 
         iRet = GetDiskFreeSpaceEx("", lpFreeBytesAvailableToCaller, lpTotalNumberOfBytes, lpTotalNumberOfFreeBytes)
         Dim Discotot As Double
-        Discotot = Math.Round((CDec(lpTotalNumberOfBytes) / CDec((1024 * 1024))), 2)
+        Discotot = Math.Round(CDec(lpTotalNumberOfBytes) / (1024 * 1024), 2)
 
         Dim memory As New MEMORYSTATUS
         GlobalMemoryStatus(memory)
@@ -46,8 +46,8 @@ Module mGeneral
         Dim MemDisp As Double
         Dim MemTot As Double
 
-        RamTot = Math.Round((CDec(memory.dwAvailPhys) / CDec((1024 * 1024))), 2)
-        MemTot = Math.Round((CDec(memory.dwTotalPhys) / CDec((1024 * 1024))), 2)
+        RamTot = Math.Round(CDec(memory.dwAvailPhys) / (1024 * 1024), 2)
+        MemTot = Math.Round(CDec(memory.dwTotalPhys) / (1024 * 1024), 2)
 
         MemDisp = MemTot + Discotot
 
