@@ -62,10 +62,8 @@ Module mGeneral
 
         Dim retVal As Integer
         Dim fVar1 As String
-        Dim fVar2 As String
 
         fVar1 = Space(128)
-        fVar2 = ""
 
         retVal = SystemParametersInfo(SPI_GETOEMINFO, fVar1.Length(), fVar1, 0)
 
