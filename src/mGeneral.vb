@@ -378,7 +378,6 @@ Module mGeneral
         Dim hex_string As String
         Dim bit_num As Integer
         Dim digit_num As Integer
-        Dim digit_value As Integer
         Dim bit_value As Integer
         Dim total_value As Integer
 
@@ -420,7 +419,6 @@ Module mGeneral
     ''' </summary>
     Public Function GetDriveName(ByVal vlongname As String) As String
         Dim Cont As Integer
-        Dim plen As Integer
         Dim Letra As String
         vlongname = Trim(vlongname)
         vDriveName = ""
